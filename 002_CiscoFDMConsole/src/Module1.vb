@@ -612,7 +612,7 @@ Module Module1
                             ShowFDMMenu(API)
                     End Select
                 Case "listdhcprelay"
-                    Dim dhcplist As FDM_DHCPServerlist = API.FDM_getDHCPRelayService()
+                    Dim dhcplist As FDM_DHCPRelayServiceslist = API.FDM_getDHCPRelayService()
                     Dim dhcpitemcount As Integer = 0
                     dhcpitemcount = dhcplist.items.Count
                     Console.WriteLine("")
