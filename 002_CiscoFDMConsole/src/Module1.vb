@@ -361,7 +361,38 @@ Module Module1
                         Case Else
                             ShowFDMMenu(API)
                     End Select
-                Case "dump", "groupdump"
+                Case "dump"
+                    Dim accessrules As New List(Of FDM_AccessRule)
+                    For Each policy In API.FDM_getAccessPolicies.items
+                        accessrules.AddRange(API.FDM_getAllAccessRulesByAccessPolicyId(policy.id).items)
+                    Next
+                    Dim dumpfile As String = IO.Path.Combine(Apppath, "accessrules.json")
+                    IO.File.WriteAllText(dumpfile, JsonConvert.SerializeObject(accessrules, Formatting.Indented))
+                    Console.WriteLine("Access Rules written to " & dumpfile)
+                    Console.WriteLine("")
+                    Console.Write("Choose Q: Quit, M: Menu ")
+                    Select Case Console.ReadLine.ToString
+                        Case "q", "Q" 'Quit
+                            Exit Sub
+                        Case "m", "M"
+                            ShowFDMMenu(API)
+                        Case Else
+                            ShowFDMMenu(API)
+                    End Select
+                Case "groupdump"
+                    Dim groupfile As String = IO.Path.Combine(Apppath, "networkgroups.json")
+                    IO.File.WriteAllText(groupfile, JsonConvert.SerializeObject(API.FDM_getNetworkObjectGroups.items, Formatting.Indented))
+                    Console.WriteLine("Network Object Groups written to " & groupfile)
+                    Console.WriteLine("")
+                    Console.Write("Choose Q: Quit, M: Menu ")
+                    Select Case Console.ReadLine.ToString
+                        Case "q", "Q" 'Quit
+                            Exit Sub
+                        Case "m", "M"
+                            ShowFDMMenu(API)
+                        Case Else
+                            ShowFDMMenu(API)
+                    End Select
                 Case "listsnmp"
                     Dim fdmsnmplist As FDM_SNMPHostlist = API.FDM_getSNMPHostList
                     Dim fdmsnmpserver As FDM_SNMPServerList
