@@ -646,6 +646,16 @@ Module Module1
                     Dim dhcplist As FDM_DHCPRelayServiceslist = API.FDM_getDHCPRelayService()
                     Dim dhcpitemcount As Integer = 0
                     dhcpitemcount = dhcplist.items.Count
+                    Console.WriteLine("DHCP Relay Services: " & dhcpitemcount)
+                    For Each service In dhcplist.items
+                        Console.WriteLine("Name: " & service.name)
+                        For Each server In service.servers
+                            Console.WriteLine("   Server: " & server.server.name & " Interface: " & server.Interface.name)
+                        Next
+                        For Each agent In service.agents
+                            Console.WriteLine("   Agent Interface: " & agent.Interface.name & " IPv4 Relay: " & agent.enableipv4Relay)
+                        Next
+                    Next
                     Console.WriteLine("")
                     Console.Write("Choose Q: Quit, M: Menu ")
                     Select Case Console.ReadLine.ToString
