@@ -201,8 +201,8 @@ Public Class CiscoFTDApiClass
     ''' </summary>
     Private Function FDM_getList(Of T)(ByVal path As String) As T
         Dim items As New JArray
-        Dim paging As New FDMpagingitem With {.count = 1}
-        Do While items.Count < paging.count
+        Dim paging As FDMpagingitem
+        Do
             Dim response As FDMData = FDM_Request("GET", path & If(path.Contains("?"), "&", "?") & "offset=" & items.Count, Nothing)
             If Not response.ResponseCode.StartsWith("2") Then Return Nothing
             Dim page As JObject = JObject.Parse(response.JsonData)
@@ -211,7 +211,7 @@ Public Class CiscoFTDApiClass
                 items.Add(item)
             Next
             paging = page("paging").ToObject(Of FDMpagingitem)()
-        Loop
+        Loop While items.Count < paging.count
         Return New JObject(New JProperty("items", items)).ToObject(Of T)()
     End Function
 
