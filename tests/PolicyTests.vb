@@ -30,6 +30,8 @@ Public Class PolicyTests
         Assert.Contains("Name WebPortForward Type STATIC Src Interface inside Original Network web-server Src Port HTTPS Dst Interface outside Interface Translated Port HTTPS", output)
         Assert.Contains("Name DmzPool Type DYNAMIC Src Interface inside Original Network dmz-network Dst Interface outside public-web", output)
         Assert.Contains("Name WebStatic Type STATIC Src Interface inside Original Network web-server Src Port HTTP Dst Interface outside public-web Translated Port HTTP-8080", output)
+        Dim rules As FDM_objectNatRuleList = Device.API.FDM_getobjectNATRules(Device.API.FDM_getObjectNATRuleContainers.items(0).ID)
+        Assert.Equal({True, False, False, False}, rules.items.Select(Function(nat) nat.interfaceIPv6))
     End Sub
 
     <Fact>

@@ -15,7 +15,7 @@ End Class
 
 Public Class FDM_PortObjectGroupslist
     <Newtonsoft.Json.JsonPropertyAttribute("items")>
-    Public items As New List(Of FDM_NetworkObjectGroup)
+    Public items As New List(Of FDM_PortObjectGroup)
     <Newtonsoft.Json.JsonPropertyAttribute("paging")>
     Public paging As FDMpagingitem
 End Class

@@ -100,7 +100,7 @@ Public Class FDM_ArchivedBackup
     Public serialNumber As String
     Public modelNumber As String
     Public modelId As String
-    Public buidlVersion As String
+    Public buildVersion As String
     Public schemaVersion As String
     Public id As String
     Public type As String = "archivedbackup"

@@ -43,7 +43,7 @@ Public Class FDM_DHCPRelayServices
     <Newtonsoft.Json.JsonPropertyAttribute("id")>
     Public id As String
     <Newtonsoft.Json.JsonPropertyAttribute("type")>
-    Public type As String = "dhcprelayservicve"
+    Public type As String = "dhcprelayservice"
     <Newtonsoft.Json.JsonPropertyAttribute("links")>
     Public links As FDM_links
 End Class
@@ -134,7 +134,7 @@ Public Class FDM_PhysicalInterface
     Public gigabitInterface As Boolean
     Public id As String
     Public type As String = "physicalinterface"
-    Public link As FDM_links
+    Public links As FDM_links
 End Class
 
 Public Class FDM_interfaceipv4
@@ -228,5 +228,5 @@ Public Class FDM_subinterface
     Public subIntfId As Integer
     Public vlanId As String
     Public type As String = "subinterface"
-    Public link As FDM_links
+    Public links As FDM_links
 End Class

@@ -44,10 +44,7 @@ Public Class FDM_objectNATRuleWrapper
     <JsonProperty("dns")>
     Public dns As Boolean
 
-    ''' <summary>
-    ''' This field is serialized under the key interfaceIPv6dns, not interfaceIPv6.
-    ''' </summary>
-    <JsonProperty("interfaceIPv6dns")>
+    <JsonProperty("interfaceIPv6")>
     Public interfaceIPv6 As Boolean
 
     <JsonProperty("routeLookup")>
