@@ -17,10 +17,11 @@ Public Class SnmpSyslogTests
     End Sub
 
     <Fact>
-    Public Sub CreatesnmpWithoutCommunityIsRefused()
+    Public Sub CreatesnmpStopsOnAMissingCommunityOrAWrongChoice()
         Dim output As String = Device.Menu("createsnmp", "", "2", "1", "q")
         Assert.Contains("No Community name added", output)
-        Assert.Contains("Error: The name of the object/snmphosts item must not be empty", output)
+        Assert.DoesNotContain("Select Network Interface", output)
+        Assert.Contains("Error: ", Device.Menu("createsnmp", "ro-typo", "second"))
     End Sub
 
     <Fact>

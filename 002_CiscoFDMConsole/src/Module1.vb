@@ -123,7 +123,7 @@ Module Module1
     ''' Every action except accesspolicy and the error paths ends by calling ShowFDMMenu again, so
     ''' each menu round adds a stack frame. Choosing Q returns from the current frame, and every
     ''' caller returns right after its recursive call, so the whole chain unwinds and Main ends. The
-    ''' Catch block is empty, so an exception in any action also ends the session without a message.
+    ''' Catch block prints the message of an exception in any action, and the session then ends.
     ''' </summary>
     Public Sub ShowFDMMenu(ByVal API As CiscoFTDApiClass)
         Try
@@ -205,7 +205,7 @@ Module Module1
                     Console.WriteLine("")
                     Console.Write("Choose Q: Quit, M: Menu ")
                     ' At end of input ReadLine returns Nothing, and calling ToString on it throws.
-                    ' The empty Catch then ends the session. Any answer other than q or Q,
+                    ' The Catch then prints it and ends the session. Any answer other than q or Q,
                     ' including an empty line, shows the menu again.
                     Select Case Console.ReadLine.ToString
                         Case "q", "Q" 'Quit
@@ -289,6 +289,7 @@ Module Module1
                         Console.WriteLine("")
                         Console.WriteLine("No Community name added, exiting.....")
                         Console.WriteLine("")
+                        Exit Sub
                     End If
                     Dim snmpsecurity As New FDM_SNMPv2SecurityConfiguration
                     snmpsecurity.community = _community
@@ -316,7 +317,7 @@ Module Module1
                     If Not String.IsNullOrEmpty(_sel) Then
                         ' Choices are shown 1-based, so an answer of 3 picks items(2). Text that
                         ' is not a number makes CDbl throw, and a number outside the list makes
-                        ' the indexer throw. Either way the empty Catch ends the session.
+                        ' the indexer throw. Either way the Catch prints it and ends the session.
                         selectedinterfaceid = physicalinterfacelist.items(CDbl(_sel) - 1)
                         If IsNothing(selectedinterfaceid) Then
                             Console.WriteLine("Failed to retrieve Physical Network Interface")
@@ -495,6 +496,8 @@ Module Module1
                     If Not IsNothing(FDMActionResult) Then
                         If FDMActionResult.Status = True Then
                             Console.WriteLine("Syslog server Succesfully created " & FDMActionResult.StatusText)
+                        Else
+                            Console.WriteLine("Error: " & FDMActionResult.StatusText)
                         End If
                     Else
                         Console.WriteLine("Failes to create Syslogserver")
@@ -591,6 +594,7 @@ Module Module1
                                     newsyslogserver.port = _newport
                                     newsyslogserver.name = _newname
                                     Dim _rspobject = API.FDM_updateSyslogServer(newsyslogserver)
+                                    If _rspobject.Status = False Then Console.WriteLine("Error: " & _rspobject.StatusText)
                                 End If
                             End If
                         End If
@@ -963,7 +967,7 @@ Module Module1
                     Console.WriteLine("No menu items choosen")
             End Select
         Catch ex As Exception
-
+            Console.WriteLine("Error: " & ex.Message)
         End Try
     End Sub
 
