@@ -266,9 +266,9 @@ Module Module1
                     End If
                 Case "report"
                     API.FDM_getNetworkObjectById("97e6cf55-e1b8-11eb-8aa2-c10996fc1101")
-                    Dim rspmsg = API.FDM_getAPIVersion()
+                    API.FDM_getAPIVersion()
 
-                    Dim firstsysteminfoobject = API.FDM_getSystemInformation
+                    API.FDM_getSystemInformation()
 
                     Console.WriteLine("")
                     Console.Write("Choose Q: Quit, M: Menu ")
@@ -648,9 +648,7 @@ Module Module1
                     End Select
                 Case "listdhcprelay"
                     Dim dhcplist As FDM_DHCPRelayServiceslist = API.FDM_getDHCPRelayService()
-                    Dim dhcpitemcount As Integer = 0
-                    dhcpitemcount = dhcplist.items.Count
-                    Console.WriteLine("DHCP Relay Services: " & dhcpitemcount)
+                    Console.WriteLine("DHCP Relay Services: " & dhcplist.items.Count)
                     For Each service In dhcplist.items
                         Console.WriteLine("Name: " & service.name)
                         For Each server In service.servers
@@ -806,14 +804,10 @@ Module Module1
                             If Not String.IsNullOrEmpty(item.name) Then
                                 Console.WriteLine("      Name: " & item.name & " State: " & item.linkState & " " & item.id)
                                 If Not IsNothing(item.ipv4) Then
-                                    Dim ipv4 As FDM_interfaceipv4 = item.ipv4
-                                    If Not IsNothing(ipv4) Then
-                                        If Not IsNothing(ipv4.ipAddress) Then
-                                            Dim ipAddress2 As FDM_IpAddress = ipv4.ipAddress
-                                            Console.WriteLine("       IP Address " & ipAddress2.ipAddress)
-                                            Console.WriteLine("       Netmask " & ipAddress2.netmask)
-                                            Console.WriteLine("       IP Standby Address " & ipAddress2.standbyIpAddress)
-                                        End If
+                                    If Not IsNothing(item.ipv4.ipAddress) Then
+                                        Console.WriteLine("       IP Address " & item.ipv4.ipAddress.ipAddress)
+                                        Console.WriteLine("       Netmask " & item.ipv4.ipAddress.netmask)
+                                        Console.WriteLine("       IP Standby Address " & item.ipv4.ipAddress.standbyIpAddress)
                                     End If
                                 End If
                                 interfaceList.items.Add(item)
