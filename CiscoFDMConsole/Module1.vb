@@ -311,15 +311,15 @@ Module Module1
                     Next
                     Console.WriteLine("")
                     Dim _sel As String = ""
-                    Dim selectedinterfaceid As FDM_PhysicalInterface
+                    Dim selectedinterface As FDM_PhysicalInterface
                     Console.Write("Select Network Interface : ")
                     _sel = Console.ReadLine
                     If Not String.IsNullOrEmpty(_sel) Then
                         ' Choices are shown 1-based, so an answer of 3 picks items(2). Text that
                         ' is not a number makes CDbl throw, and a number outside the list makes
                         ' the indexer throw. Either way the Catch prints it and ends the session.
-                        selectedinterfaceid = physicalinterfacelist.items(CDbl(_sel) - 1)
-                        If IsNothing(selectedinterfaceid) Then
+                        selectedinterface = physicalinterfacelist.items(CDbl(_sel) - 1)
+                        If IsNothing(selectedinterface) Then
                             Console.WriteLine("Failed to retrieve Physical Network Interface")
                         End If
                     End If
@@ -342,7 +342,7 @@ Module Module1
                         End If
                     End If
                     snmphost.managerAddress = _selectedmanager
-                    snmphost.interface = selectedinterfaceid
+                    snmphost.interface = selectedinterface
                     Dim result As ActionResult
                     result = API.FDM_addSNMPHost(snmphost)
                     If Not IsNothing(result) Then
@@ -473,12 +473,12 @@ Module Module1
                     Next
                     Console.WriteLine("")
                     Dim _sel As String = ""
-                    Dim selectedinterfaceid As FDM_PhysicalInterface
+                    Dim selectedinterface As FDM_PhysicalInterface
                     Console.WriteLine("Select Network Interface : ")
                     _sel = Console.ReadLine
                     If Not String.IsNullOrEmpty(_sel) Then
-                        selectedinterfaceid = physicalinterfacelist.items(CDbl(_sel) - 1)
-                        If IsNothing(selectedinterfaceid) Then
+                        selectedinterface = physicalinterfacelist.items(CDbl(_sel) - 1)
+                        If IsNothing(selectedinterface) Then
                             Console.WriteLine("Failed to retrieve Physical Network Interface")
                         End If
                     End If
@@ -486,7 +486,7 @@ Module Module1
                     _syslogname = Console.ReadLine
                     Console.Write("Enter syslog server protocol (TCP or UDP): ")
                     _syslogProtocol = Console.ReadLine
-                    newsyslog.deviceInterface = selectedinterfaceid
+                    newsyslog.deviceInterface = selectedinterface
                     newsyslog.protocol = _syslogProtocol
                     newsyslog.host = _syslogIP
                     newsyslog.port = _syslogPort
@@ -720,10 +720,10 @@ Module Module1
                             Console.WriteLine("")
                             Console.WriteLine("Pending Deployments " & pendingchangelist.items.Count)
                             Console.WriteLine("")
-                            For Each i In pendingchangelist.items
+                            For Each change In pendingchangelist.items
                                 ' The final number, which has no label, is the count of deleted
                                 ' values.
-                                Console.WriteLine("Pending : " & i.entityName & " " & i.entityType & " Updated " & i.valuesUpdated.Count & " Added " & i.valuesAdded.Count & " RefAdded " & i.referencesAdded.Count & " " & i.valuesDeleted.Count)
+                                Console.WriteLine("Pending : " & change.entityName & " " & change.entityType & " Updated " & change.valuesUpdated.Count & " Added " & change.valuesAdded.Count & " RefAdded " & change.referencesAdded.Count & " " & change.valuesDeleted.Count)
                             Next
                         Else
                             Console.WriteLine("Pending Deployment List is Emtpy")
@@ -908,13 +908,13 @@ Module Module1
                     Console.WriteLine("Cisco FDM List NAT Rules")
                     Console.WriteLine("")
 
-                    Dim fdmnatrules As FDM_NATRuleContainerList = API.FDM_getObjectNATRuleContainers
+                    Dim fdmnatcontainers As FDM_NATRuleContainerList = API.FDM_getObjectNATRuleContainers
                     ' Only the container with exactly this name, compared case-sensitively, is
                     ' listed. NAT rules in any other container are skipped.
                     Dim findnatrulelist As String = "NGFW-Auto-NAT-Policy"
-                    For Each rule In fdmnatrules.items
-                        If rule.Name = findnatrulelist Then
-                            Dim objectnatrulelist As FDM_objectNatRuleList = API.FDM_getobjectNATRules(rule.ID)
+                    For Each container In fdmnatcontainers.items
+                        If container.Name = findnatrulelist Then
+                            Dim objectnatrulelist As FDM_objectNatRuleList = API.FDM_getobjectNATRules(container.ID)
                             For Each nat In objectnatrulelist.items
                                 ' The output has four variants. When the translated network is the
                                 ' interface, no translated network name is printed. STATIC rules

@@ -11,11 +11,11 @@ Public Class FDM_accessdefaultaction
     Public eventLogAction As String
     Public intrusionPolicy As String
     Public syslogserver As String
-    Public hitCount As FDM_Hitcocunt
+    Public hitCount As FDM_Hitcount
     Public type As String = "accessdefaultaction"
 
 End Class
-Public Class FDM_Hitcocunt
+Public Class FDM_Hitcount
     Public hitCount As Long
     ''' <summary>
     ''' Timestamps are kept as raw strings and nothing here parses them.
