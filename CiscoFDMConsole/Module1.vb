@@ -76,7 +76,7 @@ Module Module1
                     Console.WriteLine("Running on Trial license, " & TrialDays - InstallationDays & " days left.")
                     Console.WriteLine("")
                 End If
-                ' Debug mode only adds this banner in the code shown here.
+                ' Debug mode only adds this banner.
                 If (ApplicationDebug) = True Then
                     Console.ForegroundColor = ConsoleColor.Blue
                     Console.WriteLine("Debug Mode!")
